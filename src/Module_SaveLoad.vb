@@ -179,7 +179,7 @@ Module Module_SaveLoad
         Dim PathAndFileName As String = Application.StartupPath & "\" & AssemblyName() & "_INI.txt"
         If My.Computer.FileSystem.FileExists(PathAndFileName) Then
             Dim f As StreamReader = File.OpenText(PathAndFileName)
-            Do While Not f.EndOfStream
+            Do While f IsNot Nothing AndAlso Not f.EndOfStream
                 Dim l As String = f.ReadLine
                 ' Lines may come in any order. Unknown names and header lines match no case and
                 ' are ignored.

@@ -86,6 +86,17 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub Load_ReturnsWhenTheFileCannotBeOpened()
+        ' Held without sharing, the settings file exists but cannot be opened. Load_INI runs on a
+        ' thread of its own, so that a hang fails the test.
+        Using File.Open(IniFile, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+            Dim load As New Threading.Thread(AddressOf Load_INI) With {.IsBackground = True}
+            load.Start()
+            Assert.True(load.Join(10000))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LimitFormPosition_PullsAFormOffEveryScreenBackInside()
         For Each place As Point In {New Point(-5000, -5000), New Point(5000, 5000)}
             Using frm As New Form With {.StartPosition = FormStartPosition.Manual, .Bounds = New Rectangle(place, New Size(300, 200))}
