@@ -37,6 +37,7 @@ Module Module_SaveLoad
     ''' SB is the bounding rectangle of all working areas, so the form may sit on any monitor.
     ''' </summary>
     Private Sub GetMaxScreenBounds()
+        SB = New Rectangle
         For Each scr As Screen In Screen.AllScreens
             SB = Rectangle.Union(SB, scr.WorkingArea)
         Next
