@@ -105,7 +105,7 @@ Public Class Form1
         SetSpeedAndVolume()
     End Sub
 
-    Private Sub txt_SlotTTS_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txt_SlotTextInput.TextChanged
+    Private Sub txt_SlotTextInput_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txt_SlotTextInput.TextChanged
         ' Val reads the leading number and gives 0 for non-numeric text, e.g. "12x" gives 12 and
         ' "" gives 0.
         InputSlot = CInt(Val(txt_SlotTextInput.Text))
