@@ -127,8 +127,7 @@ Module Module_SaveLoad
 
     '-----------------------------------------------
     Private Function AssemblyName() As String
-        Dim N As String = System.Reflection.Assembly.GetExecutingAssembly.GetName.Name
-        Return N
+        Return System.Reflection.Assembly.GetExecutingAssembly.GetName.Name
     End Function
 
     '******************************************************************************************
