@@ -102,7 +102,7 @@ Module Module_SaveLoad
     ''' Val only accepts "." as the decimal separator, so a comma is turned into a point first.
     ''' </summary>
     Private Function Val_Double(ByVal l As String) As Double
-        Return CDbl(Val(l.Replace(",", ".")))
+        Return Val(l.Replace(",", "."))
     End Function
     Friend Function Val_Int(ByVal l As String) As Integer
         Return CInt(Val(l))
