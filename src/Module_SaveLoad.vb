@@ -17,9 +17,8 @@ Module Module_SaveLoad
     '---app title including version-------------------------------
     Friend Function AppTitleAndVersion(Optional ByVal Title As String = "") As String
         If Title = "" Then Title = Replace(My.Application.Info.AssemblyName, "_", " ")
-        Dim s As String = ""
         Dim VV() As String = Split(My.Application.Info.Version.ToString, ".")
-        s = Title & " - V" & VV(0) & "." & VV(1)
+        Dim s As String = Title & " - V" & VV(0) & "." & VV(1)
         If VV(2) <> "0" Then s &= "." & VV(2)
         If VV(3) <> "0" Then s &= "." & VV(3)
         Return s
