@@ -88,12 +88,19 @@ Public Class Form1Tests
     <Fact>
     Public Sub Load_ReturnsWhenTheFileCannotBeOpened()
         ' Held without sharing, the settings file exists but cannot be opened. Load_INI runs on a
-        ' thread of its own, so that a hang fails the test.
-        Using File.Open(IniFile, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
-            Dim load As New Threading.Thread(AddressOf Load_INI) With {.IsBackground = True}
-            load.Start()
-            Assert.True(load.Join(10000))
-        End Using
+        ' thread of its own, so that a hang fails the test. That thread builds a Form1 default
+        ' instance of its own, so saving is off, as at start, or that Form1 would try to save.
+        Dim enabled As Boolean = EventsAreEnabled
+        EventsAreEnabled = False
+        Try
+            Using File.Open(IniFile, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+                Dim load As New Threading.Thread(AddressOf Load_INI) With {.IsBackground = True}
+                load.Start()
+                Assert.True(load.Join(10000))
+            End Using
+        Finally
+            EventsAreEnabled = enabled
+        End Try
     End Sub
 
     <Fact>
@@ -179,6 +186,8 @@ Public Class Form1Tests
         Assert.Equal(CStr(index), Saved("TTS_VoiceIndex"))
         f.Close()
         Assert.True(f.IsDisposed)
+        ' As after the program ends, the next Form1 is built with saving off until its Form1_Load.
+        EventsAreEnabled = False
     End Sub
 
     '---the slots------------------------------------------------------------------------------
